@@ -36,13 +36,19 @@ Public Class UpdateForm
             My.Computer.FileSystem.DeleteFile(strUp)
         End If
 
-        My.Computer.Network.DownloadFile(My.Settings.UpdatePath, strUp)
+        Try
+            My.Computer.Network.DownloadFile(My.Settings.UpdatePath, strUp)
 
-        Dim thisXmlDoc As New XmlDocument
-        thisXmlDoc.Load(strUp)
-        newVersion = thisXmlDoc.SelectSingleNode("update/win/version").InnerText
-        newLink = thisXmlDoc.SelectSingleNode("update/win/url").InnerText
-        thisXmlDoc = Nothing
+            Dim thisXmlDoc As New XmlDocument
+            thisXmlDoc.Load(strUp)
+            newVersion = thisXmlDoc.SelectSingleNode("update/win/version").InnerText
+            newLink = thisXmlDoc.SelectSingleNode("update/win/url").InnerText
+            thisXmlDoc = Nothing
+        Catch ex As Exception
+            MessageBox.Show("The update information could not be read because the server could not be reached or an unexpected error occurred.", "Update Check Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            System.Windows.Forms.Application.Exit()
+            Exit Sub
+        End Try
 
         lblVersion.Text = "iWriter " & newVersion
 

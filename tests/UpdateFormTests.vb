@@ -5,14 +5,14 @@ Public Class UpdateFormTests
     Private ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
     Private updater As Process
 
-    ' Starts a copy of the built updater whose UpdatePath names an update.xml of the test's own.
-    Private Sub StartUpdater(ByVal version As String, ByVal url As String)
+    ' Starts a copy of the built updater whose UpdatePath names an update.xml of the test's own (or siteFile in its folder).
+    Private Sub StartUpdater(ByVal version As String, ByVal url As String, Optional ByVal siteFile As String = "site.xml")
         Dim dir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Root, "src/bin/Debug/net48/iWriterUpdate.exe"), Path.Combine(dir, "iWriterUpdate.exe"))
         File.WriteAllText(Path.Combine(dir, "site.xml"), "<update><win><version>" & version & "</version><url>" & url & "</url></win></update>")
         Dim config = File.ReadAllText(Path.Combine(Root, "stubs/iWriterUpdate.exe.config"))
-        File.WriteAllText(Path.Combine(dir, "iWriterUpdate.exe.config"), config.Replace("http://127.0.0.1:8765/update.xml", New Uri(Path.Combine(dir, "site.xml")).AbsoluteUri))
+        File.WriteAllText(Path.Combine(dir, "iWriterUpdate.exe.config"), config.Replace("http://127.0.0.1:8765/update.xml", New Uri(Path.Combine(dir, siteFile)).AbsoluteUri))
         updater = Run("mono", Path.Combine(dir, "iWriterUpdate.exe"))
     End Sub
 
@@ -49,6 +49,14 @@ Public Class UpdateFormTests
     Public Sub SameVersionSaysNoUpdatesAndEnds()
         StartUpdater("1.0.0.0", "")
         Find("No Available Updates")
+        Find("OK", click:=True)
+        AssertEnds()
+    End Sub
+
+    <Fact>
+    Public Sub UnreachableUpdateListSaysSoAndEnds()
+        StartUpdater("2.0.0.0", "", "no-such-site.xml")
+        Find("Update Check Failed")
         Find("OK", click:=True)
         AssertEnds()
     End Sub
