@@ -14,7 +14,7 @@ Public Class UpdateForm
         End If
 
         Try
-            My.Computer.Network.DownloadFile(newLink, strDown, "", "", True, 150, True)
+            My.Computer.Network.DownloadFile(newLink, strDown, "", "", True, 100000, True)
 
             Dim iW As New Process
             With iW
