@@ -29,7 +29,7 @@ Public Class UpdateForm
         End Try
     End Sub
 
-    Private Sub dlgUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub UpdateForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strUp = System.Windows.Forms.Application.StartupPath() & "\update.xml"
 
         If My.Computer.FileSystem.FileExists(strUp) Then
