@@ -6,7 +6,6 @@ Public Class UpdateForm
     Dim newLink As String
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-        Dim strUp = System.Windows.Forms.Application.StartupPath() & "\update.xml"
         Dim strDown = System.Windows.Forms.Application.StartupPath() & "\updates\iwriter.exe"
 
         If My.Computer.FileSystem.FileExists(strDown) Then
