@@ -20,7 +20,7 @@ Partial Class UpdateForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.btnUpdate = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnClose = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.lblVersion = New System.Windows.Forms.Label
         Me.SuspendLayout()
@@ -34,13 +34,13 @@ Partial Class UpdateForm
         Me.btnUpdate.TabIndex = 1
         Me.btnUpdate.Text = "Download Update"
         '
-        'Button1
+        'btnClose
         '
-        Me.Button1.Location = New System.Drawing.Point(198, 54)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(125, 23)
-        Me.Button1.TabIndex = 7
-        Me.Button1.Text = "Close"
+        Me.btnClose.Location = New System.Drawing.Point(198, 54)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(125, 23)
+        Me.btnClose.TabIndex = 7
+        Me.btnClose.Text = "Close"
         '
         'Label1
         '
@@ -70,7 +70,7 @@ Partial Class UpdateForm
         Me.ControlBox = False
         Me.Controls.Add(Me.lblVersion)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.btnUpdate)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
@@ -86,7 +86,7 @@ Partial Class UpdateForm
 
     End Sub
     Friend WithEvents btnUpdate As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lblVersion As System.Windows.Forms.Label
 End Class
